@@ -73,11 +73,11 @@ End Class
 
 Public Class Fields
     Private ReadOnly moRecordset As Recordset
-    Private ReadOnly maoSpalten As IList(Of Schema.NpgsqlDbColumn)
+    Private ReadOnly maoSpalten As List(Of Schema.NpgsqlDbColumn)
 
-    Friend Sub New(ByVal oRecordset As Recordset, ByVal aoSpalten As IList(Of Schema.NpgsqlDbColumn))
+    Friend Sub New(ByVal oRecordset As Recordset, ByVal aoSpalten As IEnumerable(Of Schema.NpgsqlDbColumn))
         moRecordset = oRecordset
-        maoSpalten = aoSpalten
+        maoSpalten = New List(Of Schema.NpgsqlDbColumn)(aoSpalten)
     End Sub
 
     Public ReadOnly Property Count As Integer
@@ -91,7 +91,7 @@ Public Class Fields
         Get
             Dim lngNr As Integer
             If TypeOf oIndex Is String Then
-                lngNr = Enumerable.ToList(maoSpalten).FindIndex(Function(o) String.Equals(o.ColumnName, oIndex, StringComparison.OrdinalIgnoreCase))
+                lngNr = maoSpalten.FindIndex(Function(o) String.Equals(o.ColumnName, oIndex, StringComparison.OrdinalIgnoreCase))
                 If lngNr < 0 Then Throw New IndexOutOfRangeException(oIndex)
             Else
                 lngNr = oIndex
