@@ -36,6 +36,7 @@ Public Class frmMain
                 Me.Cursor = Cursors.Default
                 bInit = True
             Else
+                Me.Cursor = Cursors.Default
                 Exit Function
             End If
 
@@ -113,6 +114,7 @@ Public Class frmMain
             If szServernameManuell <> "" Then szServerName = szServernameManuell
 
             'Zugangsdatei für Klasse Ucommand statt DSN: 
+            If Not moProgramminfo.acoUserDB Is Nothing AndAlso moProgramminfo.acoUserDB.State <> 0 Then moProgramminfo.acoUserDB.Close()
             moProgramminfo.acoUserDB = New ADODB.Connection
             moProgramminfo.acoUserDB.ConnectionString = New String("Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog= " & szGDSPDBName & ";" + "Data Source=" & szServerName)
             moProgramminfo.acoUserDB.Open()
@@ -146,8 +148,9 @@ Public Class frmMain
             szMandantDBConnect = New String("Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog=" & szDBName & ";" + "Data Source=" & szAblageServer)
 
             'Parameter-Connection initialisieren       
+            If Not moProgramminfo.acoDB Is Nothing AndAlso moProgramminfo.acoDB.State <> 0 Then moProgramminfo.acoDB.Close()
             moProgramminfo.acoDB = New ADODB.Connection
-            moProgramminfo.acoDB.ConnectionString = New String("Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog= " & szDBName & ";" + "Data Source=" & szServerName)
+            moProgramminfo.acoDB.ConnectionString = szMandantDBConnect
             moProgramminfo.acoDB.Open()
 
             txtServername.Text = szServerName

@@ -17,4 +17,15 @@ Public Class Connection
         oNpgsqlConnection = New NpgsqlConnection(oPostgres.ConnectionString)
         oNpgsqlConnection.Open()
     End Sub
+
+    ' 0 geschlossen, 1 geöffnet
+    Public ReadOnly Property State As Integer
+        Get
+            Return If(oNpgsqlConnection Is Nothing, 0, oNpgsqlConnection.State And System.Data.ConnectionState.Open)
+        End Get
+    End Property
+
+    Public Sub Close()
+        oNpgsqlConnection.Close()
+    End Sub
 End Class

@@ -32,6 +32,11 @@ Public Class frmMainTests
         Using oForm As New frmMain
             Assert.True(oForm.bInitMandantentabelle())
             Assert.Equal("localhost", oSteuerelement(oForm, "txtServername").Text)
+
+            ' Die Mandantendatenbank liegt auf dem Server aus Mandanten.ServerName, nicht auf dem eingegebenen
+            Assert.True(oForm.bInitMandantentabelle("127.0.0.1"))
+            Dim oProgramminfo As Ralvetia.BLayer.Gehrprogramme.Programminfo2 = GetType(frmMain).GetField("moProgramminfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)
+            Assert.Contains("Data Source=localhost", oProgramminfo.acoDB.ConnectionString)
         End Using
     End Sub
 
