@@ -1,5 +1,5 @@
 Imports ADODB
-Imports Ralvetia.KLassen.smErrorHelper
+Imports Ralvetia.Klassen.smErrorHelper
 Imports System.Data
 
 Public Class frmMain
@@ -82,7 +82,7 @@ Public Class frmMain
 
             szPfad = Application.StartupPath
             szDateiname = "Ralvetia_Dispo_Sp"
-            If Ralvetia.KLassen.smFileHelper.bExistFile(szPfad & "\" & szDateiname & ".ini") = False Then
+            If Ralvetia.Klassen.smFileHelper.bExistFile(szPfad & "\" & szDateiname & ".ini") = False Then
                 MsgBox("Datei 'Ralvetia_Dispo_SP.ini' nicht gefunden! Vorgang wird abgebrochen.")
                 End
             End If
@@ -138,8 +138,8 @@ Public Class frmMain
             dtTableMandanten = moProgramminfo.oDbMain.oRalvetiaDispoSpUser.oTabMandanten.dtLoad()
 
             For Each oDataRow In dtTableMandanten.Rows
-                szAblageServer = Ralvetia.KLassen.smDataRow.oValue(oDataRow, "ServerName")
-                szDBName = Ralvetia.KLassen.smDataRow.oValue(oDataRow, "Katalogname")
+                szAblageServer = Ralvetia.Klassen.smDataRow.oValue(oDataRow, "ServerName")
+                szDBName = Ralvetia.Klassen.smDataRow.oValue(oDataRow, "Katalogname")
                 Exit For
             Next oDataRow
 
