@@ -116,7 +116,7 @@ Public Class frmMain
             'Zugangsdatei für Klasse Ucommand statt DSN: 
             If Not moProgramminfo.acoUserDB Is Nothing AndAlso moProgramminfo.acoUserDB.State <> 0 Then moProgramminfo.acoUserDB.Close()
             moProgramminfo.acoUserDB = New ADODB.Connection
-            moProgramminfo.acoUserDB.ConnectionString = New String("Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog= " & szGDSPDBName & ";" + "Data Source=" & szServerName)
+            moProgramminfo.acoUserDB.ConnectionString = "Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog= " & szGDSPDBName & ";" + "Data Source=" & szServerName
             moProgramminfo.acoUserDB.Open()
 
 
@@ -145,7 +145,7 @@ Public Class frmMain
 
             Dim szMandantDBConnect As String
 
-            szMandantDBConnect = New String("Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog=" & szDBName & ";" + "Data Source=" & szAblageServer)
+            szMandantDBConnect = "Provider=SQLOLEDB;Password=" & szServerPW & ";" + "Persist Security Info=True;" + "User ID=" & szServerUser & ";" + "Initial Catalog=" & szDBName & ";" + "Data Source=" & szAblageServer
 
             'Parameter-Connection initialisieren       
             If Not moProgramminfo.acoDB Is Nothing AndAlso moProgramminfo.acoDB.State <> 0 Then moProgramminfo.acoDB.Close()
