@@ -204,25 +204,25 @@ Public Class frmMain
 
             aszBuf = Split(szKennwortVerschluesselt, "-")
 
-            For i = 0 To UBound((aszBuf))
+            For i = 0 To UBound(aszBuf)
                 ' Jede 8-er gruppe wird entsprechend verschlüsselt
                 Select Case i Mod 8
                     Case 0
-                        szZeichen = (Chr(aszBuf(i) Xor 71))
+                        szZeichen = Chr(aszBuf(i) Xor 71)
                     Case 1
-                        szZeichen = (Chr(aszBuf(i) Xor 101))
+                        szZeichen = Chr(aszBuf(i) Xor 101)
                     Case 2
-                        szZeichen = (Chr(aszBuf(i) Xor 104))
+                        szZeichen = Chr(aszBuf(i) Xor 104)
                     Case 3
-                        szZeichen = (Chr(aszBuf(i) Xor 114))
+                        szZeichen = Chr(aszBuf(i) Xor 114)
                     Case 4
-                        szZeichen = (Chr(aszBuf(i) Xor 71))
+                        szZeichen = Chr(aszBuf(i) Xor 71)
                     Case 5
-                        szZeichen = (Chr(aszBuf(i) Xor 109))
+                        szZeichen = Chr(aszBuf(i) Xor 109)
                     Case 6
-                        szZeichen = (Chr(aszBuf(i) Xor 98))
+                        szZeichen = Chr(aszBuf(i) Xor 98)
                     Case 7
-                        szZeichen = (Chr(aszBuf(i) Xor 72))
+                        szZeichen = Chr(aszBuf(i) Xor 72)
                     Case Else
                 End Select
                 szKennwortEntschluesselt = szKennwortEntschluesselt & szZeichen
