@@ -61,7 +61,6 @@ Public Class frmMain
     ''' </summary>
     ''' <remarks></remarks>
     Public Function bInitMandantentabelle(Optional ByVal szServernameManuell As String = "") As Boolean
-        Dim oParentinfo As New Ralvetia.Klassen.Parentinfo()
 
         Try
             bInitMandantentabelle = False
@@ -249,7 +248,7 @@ Public Class frmMain
     Private Function bSQLVersionErmitteln()
         Try
             Dim oBLLibrary As New BLayer.Library(moProgramminfo)
-            Dim oMLLibrary As New MLayer.Library
+            Dim oMLLibrary As MLayer.Library
             oMLLibrary = oBLLibrary.oSQLServerVersionInfo
             Dim szProdukt As String
             Dim szVersion As String
